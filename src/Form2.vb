@@ -53,7 +53,7 @@ Public Class Form2
         Timer1.Start()
     End Sub
 
-    Private Sub Form2_Paint(sender As Object, e As System.Windows.Forms.PaintEventArgs)
+    Private Sub Form2_Paint(sender As Object, e As System.Windows.Forms.PaintEventArgs) Handles MyBase.Paint
         e.Graphics.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
 
 

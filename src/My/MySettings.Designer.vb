@@ -40,4 +40,13 @@ Namespace My
             End Get
         End Property
     End Class
+
+    <Global.Microsoft.VisualBasic.HideModuleNameAttribute()> _
+    Friend Module MySettingsProperty
+        Friend ReadOnly Property Settings() As Global.SiteDown.My.MySettings
+            Get
+                Return Global.SiteDown.My.MySettings.Default
+            End Get
+        End Property
+    End Module
 End Namespace
