@@ -64,6 +64,9 @@ Public Class Form2
         e.Graphics.DrawLine(pen, 100, 10, 375, 10)
         e.Graphics.FillEllipse(GradientBrush, 100, 0, 373, 100)
         e.Graphics.DrawString("Toast Notification Example", StrFont, Brushes.White, 126, CInt(Me.Height / 2) - 16)
+        pen.Dispose()
+        GradientBrush.Dispose()
+        RainbowGrad.Dispose()
     End Sub
 
     Private Sub Timer1_Tick(sender As System.Object, e As System.EventArgs) Handles Timer1.Tick
