@@ -40,7 +40,7 @@ Public Class Form2
         Me.ShowInTaskbar = False
         ' Centres horizontally in the working area. For example, a width of 1920 and a form width
         ' of 300 give x = 960 - 150 = 810.
-        x = CDbl(Screen.PrimaryScreen.WorkingArea.Width) / 2 - (Me.Width / 2)
+        x = Screen.PrimaryScreen.WorkingArea.Width / 2 - (Me.Width / 2)
         Try
             ' HWND_TOPMOST keeps the window above non-topmost windows, and SWP_NOACTIVATE shows it
             ' without taking focus. SWP_NOSIZE makes the zero width and height ignored; y stays 0,

@@ -29,7 +29,7 @@ Public Class Form2Tests
         Using form As New SiteDown.Form2()
             form.Show()
             Assert.False(form.ShowInTaskbar)
-            Dim x As Integer = CDbl(Screen.PrimaryScreen.WorkingArea.Width) / 2 - (form.Width / 2)
+            Dim x As Integer = Screen.PrimaryScreen.WorkingArea.Width / 2 - (form.Width / 2)
             Assert.Contains(" to [" & x & ",0x", output)
         End Using
     End Sub
