@@ -57,16 +57,16 @@ Public Class Form2
         e.Graphics.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
 
 
-        Dim RainbowGrad As New LinearGradientBrush(New Point(100, 0), New Point(Me.Width, Me.Height), Color.White, Color.Silver)
-        e.Graphics.FillRectangle(RainbowGrad, 100, 0, Me.Width, Me.Height)
+        Dim BackgroundGrad As New LinearGradientBrush(New Point(100, 0), New Point(Me.Width, Me.Height), Color.White, Color.Silver)
+        e.Graphics.FillRectangle(BackgroundGrad, 100, 0, Me.Width, Me.Height)
         Dim GradientBrush As New LinearGradientBrush(New Point(0, 0), New Point(Me.Width, Me.Height), Color.FromArgb(255, 255, 0, 0), Color.FromArgb(255, 0, 0, 255))
-        Dim pen As New Pen(RainbowGrad)
+        Dim pen As New Pen(BackgroundGrad)
         e.Graphics.DrawLine(pen, 100, 10, 375, 10)
         e.Graphics.FillEllipse(GradientBrush, 100, 0, 373, 100)
         e.Graphics.DrawString("Toast Notification Example", StrFont, Brushes.White, 126, CInt(Me.Height / 2) - 16)
         pen.Dispose()
         GradientBrush.Dispose()
-        RainbowGrad.Dispose()
+        BackgroundGrad.Dispose()
     End Sub
 
     Private Sub Timer1_Tick(sender As System.Object, e As System.EventArgs) Handles Timer1.Tick
